@@ -18,7 +18,7 @@ mysql pos < db/schema.sql
 dotnet build src/App.vbproj -nologo -v q
 
 mkdir -p run
-[ -f run/nginx.pid ] && nginx -p "$PWD/run/" -c "$PWD/nginx.conf" -s stop 2> /dev/null || true
+[ -f /run/sale-report-nginx.pid ] && nginx -p "$PWD/run/" -c "$PWD/nginx.conf" -s stop 2> /dev/null || true
 pkill -f fastcgi-mono-server4 || true
 sleep 1
 nohup fastcgi-mono-server4 /applications=/:"$PWD/src" /socket=tcp:127.0.0.1:9085 > run/fastcgi.log 2>&1 < /dev/null &
