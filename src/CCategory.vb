@@ -7,10 +7,7 @@ Namespace BackOfficeClass.Configuration
             Dim cmd As New MySqlCommand("SELECT ProductLevelID, ProductLevelName FROM productlevel " & _
                 "WHERE @id = -999 OR ProductLevelID = @id ORDER BY ProductLevelName", objCnn)
             cmd.Parameters.AddWithValue("@id", productLevelID)
-            Dim dt As New DataTable
-            Dim da As New MySqlDataAdapter(cmd)
-            da.Fill(dt)
-            Return dt
+            Return DbUtilsModule.DbUtils.GetTable(cmd)
         End Function
 
     End Class

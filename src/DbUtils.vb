@@ -6,6 +6,13 @@ Namespace DbUtilsModule
             Return value.ToString("yyyy-MM-dd", CultureInfo.InvariantCulture)
         End Function
 
+        Public Shared Function GetTable(ByVal cmd As MySqlCommand) As DataTable
+            Dim dt As New DataTable
+            Dim da As New MySqlDataAdapter(cmd)
+            da.Fill(dt)
+            Return dt
+        End Function
+
     End Class
 
 End Namespace

@@ -162,10 +162,7 @@ Namespace ReportModule
             cmd.Parameters.AddWithValue("@shop", staffid)
             cmd.Parameters.AddWithValue("@start", startDate)
             cmd.Parameters.AddWithValue("@end", endDate)
-            Dim dt As New DataTable
-            Dim da As New MySqlDataAdapter(cmd)
-            da.Fill(dt)
-            Return dt
+            Return DbUtilsModule.DbUtils.GetTable(cmd)
         End Function
 
     End Class
