@@ -69,7 +69,7 @@ Partial Public Class Reports_report_sale_new
         Dim DS As New DataSet
         Dim Ds1 As DataSet
         Dim ds2 As DataSet
-        Dim i, p As Integer
+        Dim i As Integer
         Dim temp As Integer = 0
         Dim staffid As Integer = ddlProductlevel.SelectedValue
         Dim col As Integer = 2
@@ -137,8 +137,6 @@ Partial Public Class Reports_report_sale_new
                 dt.Rows.Add(dr)
             Next
         ElseIf rd2.Checked Then
-            Dim strColumn As Integer = 0
-            strColumn = Ds1.Tables("ColumnData").Columns.Count
             For j = 0 To Ds1.Tables("ColumnData").Columns.Count - 1
                 If (j = 0) Then
                     dt.Columns.Add("Property")
