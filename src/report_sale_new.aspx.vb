@@ -323,7 +323,7 @@ Partial Public Class Reports_report_sale_new
                     Dim i As Integer = CInt(item.Item("ColSpan").Text)
                     item.Item("NO").ColumnSpan = i - 1
                     For j As Integer = 5 To i + 2
-                        CType(item, System.Web.UI.WebControls.TableRow).Cells(j).Visible = False
+                        item.Cells(j).Visible = False
                     Next
                     e.Item.CssClass = "lightblue"
                 End If
@@ -331,7 +331,7 @@ Partial Public Class Reports_report_sale_new
                     Dim i As Integer = CInt(item.Item("ColSpan").Text)
                     item.Item("NO").ColumnSpan = i - 1
                     For j As Integer = 5 To i + 2
-                        CType(item, System.Web.UI.WebControls.TableRow).Cells(j).Visible = False
+                        item.Cells(j).Visible = False
                     Next
                     e.Item.CssClass = "ghostwhite"
                 End If
@@ -340,7 +340,7 @@ Partial Public Class Reports_report_sale_new
                     If i > 0 Then
                         item.Item("NO").ColumnSpan = i - 1
                         For j As Integer = 5 To i + 2
-                            CType(item, System.Web.UI.WebControls.TableRow).Cells(j).Visible = False
+                            item.Cells(j).Visible = False
                         Next
                         e.Item.Font.Bold = True
                     End If
