@@ -29,7 +29,7 @@ Partial Public Class Reports_report_sale_new
             ViewPLevel()
             txtStartDate.Attributes.Add("onfocus", "this.blur();")
             txtEndDate.Attributes.Add("onfocus", "this.blur();")
-            txtStartDate.Text = Date.Now.AddMonths(0).AddDays(0 - Date.Now.Day + 1).ToString("dd/MM/yyyy", InvC)
+            txtStartDate.Text = Date.Now.AddDays(1 - Date.Now.Day).ToString("dd/MM/yyyy", InvC)
             txtEndDate.Text = Date.Now.Day & "/" & Date.Now.Month & "/" & Date.Now.ToString("yyyy", InvC)
         End If
     End Sub
