@@ -12,7 +12,7 @@ Namespace ReportModule
         ' DS, temp, col, payment, C_Amount, the texts, the values and j take nothing from this page.
         Public Function SaleReports(ByVal Ds1 As DataSet, ByVal ds2 As DataSet, ByVal DS As DataSet, ByVal temp As Integer, ByVal col As Integer, _
                 ByVal query3 As Boolean, ByVal query4 As Boolean, ByVal query5 As Boolean, ByVal group As Integer, ByVal payment As Boolean, _
-                ByVal staffid As Integer, ByVal startDate As String, ByVal endDate As String, ByVal C_Amount As Integer, _
+                ByVal productLevelID As Integer, ByVal startDate As String, ByVal endDate As String, ByVal C_Amount As Integer, _
                 ByVal text1 As String, ByVal text2 As String, ByVal text3 As String, ByVal text4 As String, _
                 ByVal value1 As Integer, ByVal value2 As Integer, ByVal j As Integer, ByVal objCnn As MySqlConnection) As DataTable
 
@@ -24,14 +24,14 @@ Namespace ReportModule
                     "JOIN orderdetail d ON d.TransactionID = t.TransactionID JOIN products p ON p.ProductID = d.ProductID " & _
                     "JOIN productgroup g ON g.ProductGroupID = p.ProductGroupID WHERE t.IsVoid = 0 AND" & InRange & _
                     " GROUP BY g.ProductGroupID, g.ProductGroupName, p.ProductID, p.ProductCode, p.ProductName ORDER BY " & _
-                    If(group = 1, "g.ProductGroupName, ", "") & "p.ProductCode", staffid, startDate, endDate, objCnn))
+                    If(group = 1, "g.ProductGroupName, ", "") & "p.ProductCode", productLevelID, startDate, endDate, objCnn))
             Else
                 output = NewReport(Ds1, "Date", "# Bills", "Sub Total", "Discount", "Total")
             End If
 
             Dim bills As DataTable = GetData("SELECT t.SaleDate, t.NoCustomer, t.IsVoid, COALESCE(SUM(d.Qty * d.UnitPrice), 0) AS SubTotal, " & _
                 "COALESCE(SUM(d.Discount), 0) AS Discount FROM ordertransaction t LEFT JOIN orderdetail d ON d.TransactionID = t.TransactionID " & _
-                "WHERE" & InRange & " GROUP BY t.TransactionID, t.SaleDate, t.NoCustomer, t.IsVoid", staffid, startDate, endDate, objCnn)
+                "WHERE" & InRange & " GROUP BY t.TransactionID, t.SaleDate, t.NoCustomer, t.IsVoid", productLevelID, startDate, endDate, objCnn)
             Dim periods As New SortedDictionary(Of Date, Decimal())
             Dim paid(2), void(1) As Decimal
             For Each bill As DataRow In bills.Rows
@@ -57,10 +57,10 @@ Namespace ReportModule
 
             ds2.Tables.Add(ShareSummary("PaymentSummary", GetData("SELECT pt.PayTypeName, SUM(pd.PayAmount) FROM ordertransaction t " & _
                 "JOIN paydetail pd ON pd.TransactionID = t.TransactionID JOIN paytype pt ON pt.PayTypeID = pd.PayTypeID " & _
-                "WHERE t.IsVoid = 0 AND" & InRange & " GROUP BY pt.PayTypeID, pt.PayTypeName ORDER BY pt.PayTypeName", staffid, startDate, endDate, objCnn)))
+                "WHERE t.IsVoid = 0 AND" & InRange & " GROUP BY pt.PayTypeID, pt.PayTypeName ORDER BY pt.PayTypeName", productLevelID, startDate, endDate, objCnn)))
             ds2.Tables.Add(ShareSummary("DiscountSummary", GetData("SELECT dt.DiscountTypeName, SUM(d.Discount) FROM ordertransaction t " & _
                 "JOIN orderdetail d ON d.TransactionID = t.TransactionID JOIN discounttype dt ON dt.DiscountTypeID = d.DiscountTypeID " & _
-                "WHERE t.IsVoid = 0 AND" & InRange & " GROUP BY dt.DiscountTypeID, dt.DiscountTypeName ORDER BY dt.DiscountTypeName", staffid, startDate, endDate, objCnn)))
+                "WHERE t.IsVoid = 0 AND" & InRange & " GROUP BY dt.DiscountTypeID, dt.DiscountTypeName ORDER BY dt.DiscountTypeName", productLevelID, startDate, endDate, objCnn)))
 
             Dim stat As DataTable = NewSummary("StatSummary", 4)
             AddRow(stat, "Detail", 0, "Bills", paid(0).ToString("0", InvC), Money(paid(1)), Money(If(paid(0) = 0, 0, paid(1) / paid(0))))
@@ -157,9 +157,9 @@ Namespace ReportModule
             Return If(total = 0, 0D, value * 100 / total).ToString("0.00", InvC)
         End Function
 
-        Private Function GetData(ByVal sql As String, ByVal staffid As Integer, ByVal startDate As String, ByVal endDate As String, ByVal objCnn As MySqlConnection) As DataTable
+        Private Function GetData(ByVal sql As String, ByVal productLevelID As Integer, ByVal startDate As String, ByVal endDate As String, ByVal objCnn As MySqlConnection) As DataTable
             Dim cmd As New MySqlCommand(sql, objCnn)
-            cmd.Parameters.AddWithValue("@shop", staffid)
+            cmd.Parameters.AddWithValue("@shop", productLevelID)
             cmd.Parameters.AddWithValue("@start", startDate)
             cmd.Parameters.AddWithValue("@end", endDate)
             Return DbUtilsModule.DbUtils.GetTable(cmd)

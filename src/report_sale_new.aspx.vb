@@ -71,7 +71,7 @@ Partial Public Class Reports_report_sale_new
         Dim ds2 As DataSet
         Dim i As Integer
         Dim temp As Integer = 0
-        Dim staffid As Integer = ddlProductlevel.SelectedValue
+        Dim productLevelID As Integer = ddlProductlevel.SelectedValue
         Dim col As Integer = 2
         Dim j As Integer = 1
         Dim k As Integer
@@ -116,7 +116,7 @@ Partial Public Class Reports_report_sale_new
         End If
 
         dtReport = getReport.SaleReports(Ds1, ds2, DS, temp, col, query3, query4, query5, group, payment, _
-                    staffid, DbUtilsModule.DbUtils.FormatDate(Sdate), DbUtilsModule.DbUtils.FormatDate(edate), C_Amount, "", "", "", "", 0, 0, j, objCnn)
+                    productLevelID, DbUtilsModule.DbUtils.FormatDate(Sdate), DbUtilsModule.DbUtils.FormatDate(edate), C_Amount, "", "", "", "", 0, 0, j, objCnn)
 
         If rd1.Checked Then
             For j = 0 To Ds1.Tables("ColumnData").Columns.Count - 1
