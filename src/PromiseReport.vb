@@ -8,16 +8,16 @@ Namespace ReportModule
         Const InRange As String = " t.ProductLevelID = @shop AND t.SaleDate >= @start AND t.SaleDate < DATE_ADD(@end, INTERVAL 1 DAY)"
 
         ' Ds1 gets ColumnData and DataOutput, ds2 the payment, discount, statistics and bill summaries.
-        ' query3, query4 and query5 pick the daily, product and monthly report; group 1 groups the product report.
+        ' byDay, byProduct and byMonth pick the daily, product and monthly report; group 1 groups the product report.
         ' DS, temp, col, payment, C_Amount, the texts, the values and j take nothing from this page.
         Public Function SaleReports(ByVal Ds1 As DataSet, ByVal ds2 As DataSet, ByVal DS As DataSet, ByVal temp As Integer, ByVal col As Integer, _
-                ByVal query3 As Boolean, ByVal query4 As Boolean, ByVal query5 As Boolean, ByVal group As Integer, ByVal payment As Boolean, _
+                ByVal byDay As Boolean, ByVal byProduct As Boolean, ByVal byMonth As Boolean, ByVal group As Integer, ByVal payment As Boolean, _
                 ByVal productLevelID As Integer, ByVal startDate As String, ByVal endDate As String, ByVal C_Amount As Integer, _
                 ByVal text1 As String, ByVal text2 As String, ByVal text3 As String, ByVal text4 As String, _
                 ByVal value1 As Integer, ByVal value2 As Integer, ByVal j As Integer, ByVal objCnn As MySqlConnection) As DataTable
 
             Dim output As DataTable
-            If query4 Then
+            If byProduct Then
                 output = NewReport(Ds1, "NO", "Code", "Product Name", "Unit Price", "Qty", "%", "Sub Total", "%", "Discount", "%", "Total")
                 ProductReport(output, group = 1, GetData("SELECT g.ProductGroupName, p.ProductCode, p.ProductName, SUM(d.Qty) AS Qty, " & _
                     "SUM(d.Qty * d.UnitPrice) AS SubTotal, SUM(d.Discount) AS Discount FROM ordertransaction t " & _
@@ -42,14 +42,14 @@ Namespace ReportModule
                 End If
                 paid(0) += 1 : paid(1) += total : paid(2) += bill("NoCustomer")
                 Dim day As Date = CDate(bill("SaleDate")).Date
-                If query5 Then day = day.AddDays(1 - day.Day)
+                If byMonth Then day = day.AddDays(1 - day.Day)
                 If Not periods.ContainsKey(day) Then periods.Add(day, New Decimal(2) {})
                 periods(day)(0) += 1 : periods(day)(1) += bill("SubTotal") : periods(day)(2) += bill("Discount")
             Next
-            If Not query4 Then
+            If Not byProduct Then
                 Dim sums(2) As Decimal
                 For Each period In periods
-                    AddRow(output, "Detail", 0, PeriodRow(period.Key.ToString(If(query5, "MMMM yyyy", "d MMMM yyyy"), InvC), period.Value))
+                    AddRow(output, "Detail", 0, PeriodRow(period.Key.ToString(If(byMonth, "MMMM yyyy", "d MMMM yyyy"), InvC), period.Value))
                     For i As Integer = 0 To 2 : sums(i) += period.Value(i) : Next
                 Next
                 AddRow(output, "Summary2", 0, PeriodRow("Total", sums))

@@ -75,9 +75,9 @@ Partial Public Class Reports_report_sale_new
         Dim col As Integer = 2
         Dim j As Integer = 1
         Dim k As Integer
-        Dim query3 As Boolean = 0
-        Dim query4 As Boolean = 0
-        Dim query5 As Boolean = 0
+        Dim byDay As Boolean = 0
+        Dim byProduct As Boolean = 0
+        Dim byMonth As Boolean = 0
         Dim group As Integer
         Dim C_Amount As Integer = 0
         Dim payment As Boolean = 0
@@ -94,19 +94,19 @@ Partial Public Class Reports_report_sale_new
         edate = New Date(datearr(2), datearr(1), datearr(0))
 
         If rd1.Checked Then
-            query3 = 1
-            query4 = 0
-            query5 = 0
+            byDay = 1
+            byProduct = 0
+            byMonth = 0
         End If
         If rd2.Checked Then
-            query3 = 0
-            query4 = 1
-            query5 = 0
+            byDay = 0
+            byProduct = 1
+            byMonth = 0
         End If
         If rd3.Checked Then
-            query3 = 0
-            query4 = 0
-            query5 = 1
+            byDay = 0
+            byProduct = 0
+            byMonth = 1
         End If
 
         If ddlGroupBy.SelectedValue = 1 Then
@@ -115,7 +115,7 @@ Partial Public Class Reports_report_sale_new
             group = 2
         End If
 
-        dtReport = getReport.SaleReports(Ds1, ds2, DS, temp, col, query3, query4, query5, group, payment, _
+        dtReport = getReport.SaleReports(Ds1, ds2, DS, temp, col, byDay, byProduct, byMonth, group, payment, _
                     productLevelID, DbUtilsModule.DbUtils.FormatDate(Sdate), DbUtilsModule.DbUtils.FormatDate(edate), C_Amount, "", "", "", "", 0, 0, j, objCnn)
 
         If rd1.Checked Then
