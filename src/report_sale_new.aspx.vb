@@ -75,12 +75,12 @@ Partial Public Class Reports_report_sale_new
         Dim col As Integer = 2
         Dim j As Integer = 1
         Dim k As Integer
-        Dim byDay As Boolean = 0
-        Dim byProduct As Boolean = 0
-        Dim byMonth As Boolean = 0
+        Dim byDay As Boolean = False
+        Dim byProduct As Boolean = False
+        Dim byMonth As Boolean = False
         Dim group As Integer
         Dim C_Amount As Integer = 0
-        Dim payment As Boolean = 0
+        Dim payment As Boolean = False
         Ds1 = New DataSet
         ds2 = New DataSet
         dt = New DataTable
@@ -94,19 +94,19 @@ Partial Public Class Reports_report_sale_new
         edate = New Date(datearr(2), datearr(1), datearr(0))
 
         If rd1.Checked Then
-            byDay = 1
-            byProduct = 0
-            byMonth = 0
+            byDay = True
+            byProduct = False
+            byMonth = False
         End If
         If rd2.Checked Then
-            byDay = 0
-            byProduct = 1
-            byMonth = 0
+            byDay = False
+            byProduct = True
+            byMonth = False
         End If
         If rd3.Checked Then
-            byDay = 0
-            byProduct = 0
-            byMonth = 1
+            byDay = False
+            byProduct = False
+            byMonth = True
         End If
 
         If ddlGroupBy.SelectedValue = 1 Then
